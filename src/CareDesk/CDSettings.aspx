@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="CDSettings.aspx.vb" Inherits="CareDesk_CDSettings" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="CDSettings.aspx.vb" Inherits="CareDesk_CDSettings" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -33,7 +33,7 @@
     <div id="divErrorMessage" style="">
     </div>
     
-    <asp:UpdatePanel ID="UpdatePanel3" runat="server" style="width: 100%;">
+    <asp:UpdatePanel ID="UpdatePanel3" runat="server">
         <ContentTemplate>
         <input type="text" id="txtMedHistHead" runat="server" maxlength="50" style="width:42%;" />
         <input type="text" id="txtPastMedHead" runat="server" maxlength="50" style="width:42%;" />
