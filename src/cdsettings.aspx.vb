@@ -27,10 +27,10 @@ Partial Class CareDesk_CDSettings
             Dim objCRSettings As New CareDeskSettingsDto
             Dim objCRSettingsBLL As New CareDeskSettingsBLL
 
-            ' Single quotes are doubled before saving, so "Dr's notes" is stored as "Dr''s notes".
+            ' Headings are stored as typed (the settings layer passes them as parameters), and
             ' LoadCRSettings assigns stored values back as they are.
-            objCRSettings.MedHistHead = txtMedHistHead.Value.Trim.Replace("'", "''")
-            objCRSettings.PastMedHistHead = txtPastMedHead.Value.Trim.Replace("'", "''")
+            objCRSettings.MedHistHead = txtMedHistHead.Value.Trim
+            objCRSettings.PastMedHistHead = txtPastMedHead.Value.Trim
 
             objCRSettings.ShowSignificantData = chkShowSignificantData.Checked
             objCRSettings.BlockAssessmentEdit = chkBlockAssessmentEdit.Checked
@@ -67,6 +67,9 @@ Partial Class CareDesk_CDSettings
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            ' The form is not what is stored: say so, and keep Save from overwriting the stored settings.
+            btnSettingSave.Disabled = True
+            _genFun.RunScript(Me, "ShowError('Error','Error while loading');", False)
         End Try
     End Sub
 #End Region

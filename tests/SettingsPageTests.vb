@@ -52,7 +52,7 @@ Public Class SettingsPageTests
         Save(other, "Other", "U", "chkBlockAssessmentEdit")
         Dim client = SignIn("A")
         Assert.Contains("ShowSuccess()", Save(client, "Dr's notes", "W", "chkShowSignificantData", "chkShowOPResult"))
-        Assert.Equal("Dr''s notes|Past Dr''s notes|W|chkShowSignificantData,chkShowOPResult", Shown(Open(client)))
+        Assert.Equal("Dr's notes|Past Dr's notes|W|chkShowSignificantData,chkShowOPResult", Shown(Open(client)))
         Assert.Equal("Other|Past Other|U|chkBlockAssessmentEdit", Shown(Open(other)))
     End Sub
 
