@@ -48,10 +48,9 @@ Partial Class CareDesk_CDSettings
 
     Private Sub LoadCRSettings(mhCode As String)
         Try
-            Dim objCRSettings As New CareDeskSettingsDto
             Dim objCRSettingsBLL As New CareDeskSettingsBLL
 
-            objCRSettings = objCRSettingsBLL.GetCareDeskSettings(mhCode)
+            Dim objCRSettings As CareDeskSettingsDto = objCRSettingsBLL.GetCareDeskSettings(mhCode)
             txtMedHistHead.Value = objCRSettings.MedHistHead
             txtPastMedHead.Value = objCRSettings.PastMedHistHead
 
